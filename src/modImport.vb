@@ -1,0 +1,264 @@
+Imports LibSonar
+Imports LibLorbetoWin.Globals
+
+Module modImport
+
+	''' <summary>
+	''' Builds submissions from a comma-delimited file whose first line names the columns. Markets
+	''' and works that don't match by title are created. Returns False only when a required heading
+	''' is missing; otherwise True, even when lines were skipped.
+	''' </summary>
+	Public Function ImportSubs(ByVal Filename As String) As Boolean
+
+		Dim MarketTitleField As Integer = -1
+		Dim WorkTitleField As Integer = -1
+		Dim DateSentField As Integer = -1
+		Dim DateBackField As Integer
+		Dim SaleField As Integer
+		Dim StoryCommentField As Integer
+		Dim SubCommentField As Integer
+		Dim NewMarket As clsMarket
+		Dim NewWork As clsWork
+		Dim NewSub As clsSub
+		Dim SubDay As Integer
+		Dim WorkDay As Integer
+		Dim DateToday As Date
+		Dim Fields() As String
+        Dim strData As String = ""
+        Dim ErrorsFound As Boolean
+        Dim ImportFile As String
+        Dim ImportLines() As String
+        Dim LineNum As Integer
+        Dim Idx As Integer
+        Dim Idx2 As Integer
+        Dim NumImported As Integer
+
+        ImportSubs = False
+
+        cFile.LoadTextFile(Filename, strData, False)
+        ImportFile = strData
+        ' Lines split only on vbNewLine, so a file ending lines with a bare line feed reads as one
+        ' header line.
+        ImportLines = Split(ImportFile, vbNewLine)
+
+        'check which column fields marked
+        Fields = Split(ImportLines(0), ",")
+        ' Each heading's position becomes that column's index. Where two aliases both appear, the
+        ' later column wins.
+        For Idx = 0 To UBound(Fields)
+            If cText.StringsEqual(Fields(Idx), "markettitle") Then
+                MarketTitleField = Idx
+            End If
+            If cText.StringsEqual(Fields(Idx), "storytitle") Then
+                WorkTitleField = Idx
+            End If
+            If cText.StringsEqual(Fields(Idx), "worktitle") Then
+                WorkTitleField = Idx
+            End If
+            If cText.StringsEqual(Fields(Idx), "datesent") Then
+                DateSentField = Idx
+            End If
+            If cText.StringsEqual(Fields(Idx), "dateback") Then
+                DateBackField = Idx
+            End If
+            If cText.StringsEqual(Fields(Idx), "sale") Then
+                SaleField = Idx
+            End If
+            If cText.StringsEqual(Fields(Idx), "storycomment") Then
+                StoryCommentField = Idx
+            End If
+            If cText.StringsEqual(Fields(Idx), "workcomment") Then
+                StoryCommentField = Idx
+            End If
+            If cText.StringsEqual(Fields(Idx), "subcomment") Then
+                SubCommentField = Idx
+            End If
+        Next
+
+        ' Validate that required fields exist
+        If MarketTitleField = NOT_FOUND Or WorkTitleField = NOT_FOUND Or DateSentField = NOT_FOUND Then
+            ' Nothing is imported unless all three required headings are present.
+            ImportSubs = False
+            ShowImportMessagebox()
+            Exit Function
+        End If
+
+        ' Taken once so every defaulted date sent in this file gets the same day.
+        DateToday = Now
+
+        ' Starts at 1 to skip the heading line.
+        For Idx = 1 To UBound(ImportLines)
+            'separate fields
+            Fields = Split(ImportLines(Idx), ",")
+            ' Lines with a single field, including blank ones such as a trailing newline, are
+            ' passed over without logging.
+            If UBound(Fields) > 0 Then
+                For Idx2 = 0 To UBound(Fields)
+                    Fields(Idx2) = Trim(Fields(Idx2))
+                Next
+                LineNum = Idx + 1
+
+                'if non-valid field, create the data...
+                SubDay = cProject.MarketIDByTitle(Fields(MarketTitleField))
+                ' SubDay holds the market ID and WorkDay the work ID; each is NOT_FOUND when no
+                ' record has that title.
+                WorkDay = cProject.WorkIDByTitle(Fields(WorkTitleField))
+
+                'new market
+                If SubDay = NOT_FOUND Then
+                    ' A new market gets only the title from the file; every other field starts
+                    ' blank.
+                    NewMarket = New clsMarket
+                    With NewMarket
+                        .IDCode = NOT_FOUND
+                        .Title = Fields(MarketTitleField)
+                        .Address(1) = ""
+                        .Address(2) = ""
+                        .Address(3) = ""
+                        .Address(4) = ""
+                        .Comments = ""
+                        .Guidelines = ""
+                        .Editor = ""
+                        .Email = ""
+                        .Fax = ""
+                        .Phone = ""
+                        .URL = ""
+                    End With
+                    cProject.AddMarket(NewMarket)
+                    ' The submission uses whatever IDCode the market holds after AddMarket.
+                    SubDay = NewMarket.IDCode
+                    NewMarket = Nothing
+                End If
+
+                'new work
+                If WorkDay = NOT_FOUND Then
+                    NewWork = New clsWork
+
+                    With NewWork
+                        .IDCode = NOT_FOUND
+                        .Title = Fields(WorkTitleField)
+                        .Words = 0
+                        .Genre = ""
+                        .Trunked = False
+                        If StoryCommentField Then
+                            ' Each optional column is checked against the line length. A short
+                            ' line logs the raw text and sets ErrorsFound, but the record is still
+                            ' added without that value.
+                            If Fields.Length > StoryCommentField Then
+                                .Comments = Fields(StoryCommentField)
+                            Else
+                                ErrorsFound = True
+                                cLog.AddAction(ImportLines(Idx) & " doesn't have enough fields on the line. Work comment skipped.")
+                            End If
+                        End If
+                    End With
+                    cProject.AddWork(NewWork)
+                    WorkDay = NewWork.IDCode
+                    NewWork = Nothing
+                End If
+
+                'new sub
+                NewSub = New clsSub
+
+                With NewSub
+                    .MarketID = SubDay
+                    .WorkID = WorkDay
+                    If SubCommentField > 0 Then
+                        If Fields.Length > SubCommentField Then
+                            .Comments = Fields(SubCommentField)
+                        Else
+                            ErrorsFound = True
+                            cLog.AddAction(ImportLines(Idx) & " doesn't have enough fields on the line. Sub comment skipped.")
+                            .Comments = ""
+                        End If
+                    End If
+                    If DateBackField > 0 Then
+                        If Fields.Length > DateBackField Then
+                            ' A date back that won't parse is ignored without logging.
+                            If IsDate(Fields(DateBackField)) = True Then
+                                .Dateback = DateValue(Fields(DateBackField))
+                            End If
+                        Else
+                            ErrorsFound = True
+                            cLog.AddAction(ImportLines(Idx) & " doesn't have enough fields on the line. Date Back skipped.")
+                        End If
+                    End If
+                    .Sale = False
+                    .Payment = 0
+                    .Published = False
+                    If SaleField <> -1 Then
+                        If Fields.Length > SaleField Then
+                            ' "Y" in any case, or exactly "True" or "-1", means a sale; anything
+                            ' else is no sale.
+                            If UCase(Fields(SaleField)) = "Y" Or Fields(SaleField) = "True" Or Fields(SaleField) = "-1" Then
+                                .Sale = True
+                            End If
+                        Else
+                            ErrorsFound = True
+                            cLog.AddAction(ImportLines(Idx) & " doesn't have enough fields on the line. Sale/no sale skipped.")
+                        End If
+                    End If
+
+                    ' A date sent that won't parse falls back to a valid date back, then to today.
+                    If Fields.Length > DateSentField Then
+                        If Not IsDate(Fields(DateSentField)) Then
+                            If Fields.Length > DateBackField Then
+                                If IsDate(Fields(DateBackField)) = True Then
+                                    Fields(DateSentField) = Fields(DateBackField)
+                                Else
+                                    Fields(DateSentField) = cDateSubs.ShortFormatDate(DateToday)
+                                End If
+                            Else
+                                Fields(DateSentField) = cDateSubs.ShortFormatDate(DateToday)
+                            End If
+                        End If
+                    Else
+                        ErrorsFound = True
+                        cLog.AddAction(ImportLines(Idx) & " doesn't have enough fields on the line. Date Sent skipped.")
+                    End If
+
+                    ' Markets and works are already created at this point, so a line too short for
+                    ' a date sent can leave them behind without a submission. NumImported counts
+                    ' only submissions actually added.
+                    If Fields.Length > DateSentField Then
+                        If IsDate(Fields(DateSentField)) Then
+                            .IDCode = NOT_FOUND
+                            .DateSent = DateValue(Fields(DateSentField))
+                            cProject.AddSub(NewSub)
+                            NumImported = NumImported + 1
+                        End If
+                    Else
+                        ErrorsFound = True
+                        cLog.AddAction(ImportLines(Idx) & " submission doesn't have enough fields on the line. Submission NOT added.")
+                    End If
+
+                End With
+
+            End If
+        Next Idx
+
+        If Not ErrorsFound Then
+            ImportSubs = True
+            MsgBox(CStr(NumImported) & " submissions imported successfully")
+        Else
+            ' True on both paths; errors are reported through the log instead.
+            ImportSubs = True
+            MsgBox(CStr(NumImported) & " submissions imported, with errors. Please view the log file for details.")
+            ' The collected actions are written out and the log is opened for the user.
+            cLog.WriteActionsToLog(vbNewLine)
+            cFile.RunFile(cLog.CurrentLogFilename)
+        End If
+
+        Return ImportSubs
+
+    End Function
+	''' <summary>
+	''' Fields are split on every comma without quote handling, hence the rule against commas in
+	''' fields.
+	''' </summary>
+	Public Sub ShowImportMessagebox()
+		MsgBox("Your data file must be comma delimited." & vbNewLine & _
+			  "It must contain a first row with 'MarketTitle, StoryTitle (or WorkTitle), DateSent' in any order. You can also have 'DateBack', 'Sale', 'StoryComment' (or 'WorkComment') and 'SubComment'. Other column headings will be ignored. Fields must not contain commas.")
+	End Sub
+
+End Module
