@@ -1061,7 +1061,7 @@ L0:
     End Sub
 
 
-    Private Sub ViewLogFileToolStripMenuItem_Click(sender As System.Object, e As System.EventArgs) Handles ViewLogFileToolStripMenuItem.Click
+    Private Sub ViewLogFileToolStripMenuItem_Click(sender As System.Object, e As System.EventArgs) Handles ViewLogFileToolStripMenuItem.Click, ViewLogFileToolStripMenuItem1.Click
         ' Pending actions are flushed first so the opened log is current.
         cLog.WriteActionsToLog(vbCrLf)
         cFile.RunFile(cLog.CurrentLogFilename)

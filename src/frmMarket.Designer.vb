@@ -145,7 +145,6 @@ Partial Class frmMarket
         Me.cmdLabel.Text = "Print Mailing Label"
         Me.ToolTip1.SetToolTip(Me.cmdLabel, "Print Mailing Label")
         Me.cmdLabel.UseVisualStyleBackColor = True
-        Me.cmdLabel.Visible = False
         '
         'cmdExit
         '

@@ -166,8 +166,8 @@ EH:
 			
 		End If
 		
-		' Hiding rather than closing returns control from ShowDialog to the caller.
-		Me.Hide()
+		' Closing a modal form returns control from ShowDialog to the caller without disposing it.
+		Me.Close()
 		
 		cDelay.DoEvents()
 		
@@ -331,9 +331,8 @@ EH:
 	End Sub
 
     ''' <summary>
-    ''' The array follows the order of PanelAddr.Controls, which is the order the designer adds the
-    ''' boxes: txtAddress1, txtAddress4, txtAddress3, txtAddress2. So txtAddress(1) is txtAddress4,
-    ''' and reordering those Controls.Add calls changes which box holds which address line.
+    ''' The array holds the address boxes from top to bottom, txtAddress1 to txtAddress4, whatever
+    ''' the order of PanelAddr.Controls.
     ''' </summary>
     Private Sub SetupAddressBoxes()
 		
@@ -342,7 +341,7 @@ EH:
         Dim i As Integer = 0
 		
         ' Only slots 0 to 3 get filled, one per text box in the panel.
-        For Each ctl In Me.PanelAddr.Controls
+        For Each ctl In New Control() {txtAddress1, txtAddress2, txtAddress3, txtAddress4}
 			
             If TypeOf ctl Is System.Windows.Forms.TextBox Then
 				

@@ -164,7 +164,7 @@ ErrorTrap:
 			If MsgBox("You will lose all changes if you exit", MsgBoxStyle.OkCancel) = MsgBoxResult.Cancel Then Exit Sub
 		End If
 
-		Me.Hide()
+		Me.Close()
 
 		Exit Sub
 

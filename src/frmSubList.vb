@@ -10,7 +10,7 @@ Public Class frmSubList
     Private ByWork As Boolean 'else by market
     Private SuppressChange As Boolean
 
-    Private lvwColumnSorter As LibSpacejockWin.clsListViewSort
+    Private lvwColumnSorter As New LibSpacejockWin.clsListViewSort
 
     Public Sub ShowSubs(ByVal ByWorkTrueOrMarketFalse As Boolean)
         On Error GoTo L0
@@ -100,8 +100,8 @@ L0:
     End Sub
 
     Private Sub cmdExit_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdExit.Click
-        ' Hide ends ShowDialog without disposing the form.
-        Hide()
+        ' Close ends ShowDialog without disposing the form.
+        Close()
         cDelay.DoEvents()
     End Sub
 
@@ -180,7 +180,7 @@ L0:
         Resume Next
     End Sub
 
-    Private Sub ListView1_DoubleClick(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub ListView1_DoubleClick(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles ListView1.DoubleClick
         On Error GoTo L0
         Dim SubID As Integer
         Dim SaveLine As Integer

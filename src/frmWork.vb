@@ -123,7 +123,7 @@ DbgSJ_keep:
         If Dirty = True Then
             If MsgBox("You will lose all changes if you exit", MsgBoxStyle.OkCancel) = MsgBoxResult.Cancel Then Exit Sub
         End If
-        Hide()
+        Close()
         Exit Sub
 DbgSJ_keep:
         Call cLog.AddAction(Err.Description, System.Reflection.MethodBase.GetCurrentMethod)
@@ -323,7 +323,7 @@ DbgSJ_keep:
                     Item.Tag = cMainSub.IDCode
                     Item.UseItemStyleForSubItems = True
                     Item.ForeColor = Color.DarkGreen
-                ElseIf cMainSub.Dateback = #12:00:00 AM# Then
+                ElseIf cMainSub.Dateback <= Date.FromOADate(0) Then
                     Item = ListView1.Items.Add(Format(cMainSub.DateSent, "yyyy-MM-dd"))
                     Item.SubItems.Add("> Sent to " & cMarket.Title)
                     Item.Tag = cMainSub.IDCode

@@ -1,5 +1,5 @@
 Imports LibSonar
-Imports LibLorbetoWin.Globals
+Imports LibSpacejockWin.Globals
 
 Module modFillSubsList
 

@@ -1,5 +1,5 @@
 Imports LibSonar
-Imports LibLorbetoWin.Globals
+Imports LibSpacejockWin.Globals
 
 Module modImport
 
@@ -37,9 +37,8 @@ Module modImport
 
         cFile.LoadTextFile(Filename, strData, False)
         ImportFile = strData
-        ' Lines split only on vbNewLine, so a file ending lines with a bare line feed reads as one
-        ' header line.
-        ImportLines = Split(ImportFile, vbNewLine)
+        ' Lines end in CR LF or in a bare line feed.
+        ImportLines = Split(Replace(ImportFile, vbCrLf, vbLf), vbLf)
 
         'check which column fields marked
         Fields = Split(ImportLines(0), ",")
