@@ -152,11 +152,16 @@ Namespace Globals
         End Function
 
         ''' <summary>
-        ''' Opens a file, folder or URL with the desktop's opener; a failure is logged.
+        ''' Opens a file, folder or URL with the desktop's opener, xdg-open where paths use "/";
+        ''' a failure is logged.
         ''' </summary>
         Public Sub RunFile(ByVal Target As String)
             Try
-                Process.Start(Target)
+                If Path.DirectorySeparatorChar = "/"c Then
+                    Process.Start("xdg-open", """" & Target.Replace("""", "\""") & """")
+                Else
+                    Process.Start(Target)
+                End If
             Catch ex As Exception
                 cLog.AddAction("Could not open " & Target & ": " & ex.Message, MethodBase.GetCurrentMethod)
             End Try
