@@ -142,7 +142,7 @@ Public Class FileJobTests
                 Main.ViewLogFileToolStripMenuItem1.PerformClick()
                 Main.OpenSettingsFolderToolStripMenuItem.PerformClick()
                 Dim Log As String = Path.Combine(DataFolder, "log.txt")
-                Assert.Equal({Log, Log, DataFolder}, Opened())
+                Assert.Equal({DataFolder, Log, Log}, Opened(3))
             End Sub)
     End Sub
 End Class

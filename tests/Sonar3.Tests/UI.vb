@@ -17,6 +17,10 @@ Friend Module UI
     Public ReadOnly Root As String = Path.Combine(Path.GetTempPath(), "Sonar3.Tests." & Process.GetCurrentProcess().Id)
     Public ReadOnly DataFolder As String = Path.Combine(Root, "config", "Sonar3")
     Private ReadOnly Recorded As New HashSet(Of IntPtr)
+    ''' <summary>
+    ''' When a test's dialogs are closed for it; MinValue once that happened.
+    ''' </summary>
+    Private Deadline As Date = Date.MaxValue
     Private ReadOnly OpenerLog As String = Path.Combine(Root, "opened.txt")
 
     Sub New()
@@ -61,8 +65,10 @@ Friend Module UI
                          Answers.Clear()
                          Messages.Clear()
                          File.Delete(OpenerLog)
+                         Deadline = Now.AddSeconds(60)
                          Try
                              Body()
+                             If Deadline = Date.MinValue Then Throw New TimeoutException("A dialog was left open")
                              If Answers.Count > 0 Then Throw New Exception(Answers.Count & " expected dialog(s) never showed")
                          Catch ex As Exception
                              Failure = ex
@@ -136,10 +142,20 @@ Friend Module UI
     End Sub
 
     ''' <summary>
-    ''' Focuses a row and double-clicks it.
+    ''' The next date picker is answered with this date.
+    ''' </summary>
+    Sub AnswerDate(ByVal D As Date)
+        AnswerNamed("frmGetDate", Sub(F)
+                                      CType(F.GetType().GetField("Calendar").GetValue(F), MonthCalendar).SetDate(D)
+                                      ClickButton(F, "OK")
+                                  End Sub)
+    End Sub
+
+    ''' <summary>
+    ''' Focuses the first row whose text starts with Text and double-clicks it.
     ''' </summary>
     Sub DoubleClickRow(ByVal List As ListView, ByVal Text As String)
-        Dim Row As ListViewItem = List.Items.Cast(Of ListViewItem).First(Function(I) I.Text = Text)
+        Dim Row As ListViewItem = List.Items.Cast(Of ListViewItem).First(Function(I) I.Text.StartsWith(Text))
         List.FocusedItem = Row
         Row.Selected = True
         Raise(List, "OnDoubleClick", EventArgs.Empty)
@@ -150,15 +166,18 @@ Friend Module UI
     End Function
 
     ''' <summary>
-    ''' What the desktop's opener has been asked to open during this test.
+    ''' What the desktop's opener has been asked to open during this test, sorted; waits up to 5 s
+    ''' for Count of them, as the opener runs on its own.
     ''' </summary>
-    Function Opened() As String()
+    Function Opened(Optional ByVal Count As Integer = 1) As String()
+        Dim Lines() As String = {}
         Dim Until As Date = Now.AddSeconds(5)
-        Do While Not File.Exists(OpenerLog) AndAlso Now < Until
-            Thread.Sleep(50)
-        Loop
-        Thread.Sleep(100)
-        Return If(File.Exists(OpenerLog), File.ReadAllLines(OpenerLog), {})
+        Do
+            Thread.Sleep(100)
+            If File.Exists(OpenerLog) Then Lines = File.ReadAllLines(OpenerLog)
+        Loop While Lines.Length < Count AndAlso Now < Until
+        Array.Sort(Lines)
+        Return Lines
     End Function
 
     ''' <summary>
@@ -180,6 +199,10 @@ Friend Module UI
     Private Sub Ticker_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles Ticker.Tick
         Dim Top As Form = Application.OpenForms.Cast(Of Form).LastOrDefault(Function(F) F.Visible)
         If Top Is Nothing Then Exit Sub
+        If Now > Deadline AndAlso Top IsNot Main Then
+            Deadline = Date.MinValue
+            Top.Close()
+        End If
         If Top.GetType().Name = "MessageBoxForm" AndAlso Recorded.Add(Top.Handle) Then
             Messages.Add(Top.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(Top))
         End If
