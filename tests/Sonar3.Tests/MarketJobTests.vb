@@ -40,7 +40,7 @@ Public Class MarketJobTests
                     P.MarketByID(1).Address(I) = "Line " & I
                 Next
                 OpenProject(P)
-                Dim Boxes(), Subs() As String, Clip As String = "", Shown As Integer
+                Dim Boxes() As String = Nothing, Subs() As String = Nothing, Clip As String = "", Shown As Integer
                 Answer(Of frmPickItem)(Sub(L) DoubleClickRow(L.ListView1, "Aurora Magazine (Ann Reed)"))
                 Answer(Of frmMarket)(Sub(M)
                                          Boxes = {M.txtAddress1.Text, M.txtAddress2.Text, M.txtAddress3.Text, M.txtAddress4.Text}

@@ -95,8 +95,8 @@ Public Class SubmissionJobTests
     Sub ListByMarketAndByWorkSortEditAndEditOnDoubleClick()
         Run(Sub()
                 OpenProject(Sample())
-                Dim Listed(), Sorted(), ByWork() As String
-                Dim DoubleClicked, Edited As String
+                Dim Listed() As String = Nothing, Sorted() As String = Nothing, ByWork() As String = Nothing
+                Dim DoubleClicked As String = "", Edited As String = ""
                 Answer(Of frmSubList)(Sub(L)
                                           L.cmbTitle.SelectedIndex = 1
                                           Listed = Rows(L.ListView1, 1)
