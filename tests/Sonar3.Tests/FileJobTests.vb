@@ -1,6 +1,5 @@
 Imports System.IO.Compression
 Imports Sonar3
-Imports UI
 
 ''' <summary>
 ''' The jobs of the start, the File menu, Exit and the data folder.

@@ -1,5 +1,4 @@
 Imports Sonar3
-Imports UI
 
 ''' <summary>
 ''' The main list: its filters, rows, sorting, Find and the menus that need a project.

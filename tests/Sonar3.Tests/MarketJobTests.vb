@@ -1,5 +1,4 @@
 Imports Sonar3
-Imports UI
 
 ''' <summary>
 ''' Markets > Add, List and Delete, and the market dialog.

@@ -1,6 +1,5 @@
 Imports LibSonar
 Imports Sonar3
-Imports UI
 
 ''' <summary>
 ''' Submissions > Add, List All, List by work and by market, Delete a submission.

@@ -1,7 +1,6 @@
 Imports LibSonar
 Imports LibSpacejockWin.Globals
 Imports Sonar3
-Imports UI
 
 ''' <summary>
 ''' Tools: CSV import, Sonar2 conversion, updates; Help: about, registration, manual and links.

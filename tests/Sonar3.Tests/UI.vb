@@ -201,6 +201,7 @@ Friend Module UI
         If Top Is Nothing Then Exit Sub
         If Now > Deadline AndAlso Top IsNot Main Then
             Deadline = Date.MinValue
+            Top.DialogResult = DialogResult.Cancel
             Top.Close()
         End If
         If Top.GetType().Name = "MessageBoxForm" AndAlso Recorded.Add(Top.Handle) Then

@@ -1,5 +1,4 @@
 Imports Sonar3
-Imports UI
 
 ''' <summary>
 ''' Works > Add, List and Delete, and the work dialog.
