@@ -68,22 +68,22 @@ Public Class frmReg
 End Class
 
 ''' <summary>
-''' A modal month calendar with OK and Cancel.
+''' A modal date picker with OK and Cancel.
 ''' </summary>
 Friend Class frmGetDate
     Inherits Form
 
-    Public Calendar As New MonthCalendar With {.MaxSelectionCount = 1, .Dock = DockStyle.Top}
+    Public Picker As New DateTimePicker With {.Format = DateTimePickerFormat.Long, .Dock = DockStyle.Top}
 
     Public Sub New()
         StartPosition = FormStartPosition.CenterParent
         FormBorderStyle = FormBorderStyle.FixedDialog
+        ClientSize = New Size(260, 64)
         Dim cmdOK As New Button With {.Text = "OK", .DialogResult = DialogResult.OK, .Dock = DockStyle.Left}
         Dim cmdCancel As New Button With {.Text = "Cancel", .DialogResult = DialogResult.Cancel, .Dock = DockStyle.Right}
         Dim Buttons As New Panel With {.Dock = DockStyle.Bottom, .Height = 30}
         Buttons.Controls.AddRange(New Control() {cmdOK, cmdCancel})
-        Controls.AddRange(New Control() {Calendar, Buttons})
-        ClientSize = New Size(Calendar.Width, Calendar.Height + Buttons.Height)
+        Controls.AddRange(New Control() {Picker, Buttons})
         AcceptButton = cmdOK
         CancelButton = cmdCancel
     End Sub

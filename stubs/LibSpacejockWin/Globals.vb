@@ -332,8 +332,8 @@ Namespace Globals
         Public Function GetDate(ByVal Prompt As String, ByVal StartDate As Date) As Date
             Using F As New frmGetDate
                 F.Text = Prompt
-                F.Calendar.SetDate(StartDate)
-                Return If(F.ShowDialog() = DialogResult.OK, F.Calendar.SelectionStart, Date.FromOADate(0))
+                F.Picker.Value = StartDate
+                Return If(F.ShowDialog() = DialogResult.OK, F.Picker.Value.Date, Date.FromOADate(0))
             End Using
         End Function
     End Class

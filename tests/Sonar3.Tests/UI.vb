@@ -146,7 +146,7 @@ Friend Module UI
     ''' </summary>
     Sub AnswerDate(ByVal D As Date)
         AnswerNamed("frmGetDate", Sub(F)
-                                      CType(F.GetType().GetField("Calendar").GetValue(F), MonthCalendar).SetDate(D)
+                                      CType(F.GetType().GetField("Picker").GetValue(F), DateTimePicker).Value = D
                                       ClickButton(F, "OK")
                                   End Sub)
     End Sub

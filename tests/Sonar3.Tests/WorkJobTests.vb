@@ -32,13 +32,14 @@ Public Class WorkJobTests
     Sub ListShowsEveryWorkAndDoubleClickEditsOne()
         Run(Sub()
                 OpenProject(Sample())
-                Dim Listed() As String = Nothing, Stats() As String = Nothing, Subs() As String = Nothing
+                Dim Listed() As String = Nothing, Stats() As String = Nothing, Subs() As String = Nothing, InView As Boolean
                 Answer(Of frmPickItem)(Sub(P)
                                            Listed = Rows(P.ListView1)
                                            DoubleClickRow(P.ListView1, "The Long Night")
                                        End Sub)
                 Answer(Of frmWork)(Sub(W)
                                        Stats = {W.lblEarnings.Text, W.lblSoldTimes.Text, W.lblSubbed.Text}
+                                       InView = W.TabPage1.ClientRectangle.Contains(W.FrameStats.Bounds) AndAlso W.FrameInfo.ClientRectangle.Contains(W.cmdAddSub.Bounds)
                                        Subs = Rows(W.ListView1, 1)
                                        W.txtComments.Text = "Rewrite the ending"
                                        W.cmdSave.PerformClick()
@@ -48,6 +49,7 @@ Public Class WorkJobTests
                 Main.mnuEditWork_Click(Nothing, Nothing)
                 Assert.Equal({"The Long Night", "Glass Harbour", "Old Bones", "Quiet Hours"}, Listed)
                 Assert.Equal({"Income: 65.00", "Sold: once", "Subbed: 2 times"}, Stats)
+                Assert.True(InView)
                 Assert.Equal({"$ Sold  to Aurora Magazine (25.00)", "> Sent to Blue Pencil Review"}, Subs)
                 Assert.Equal("Rewrite the ending", cProject.WorkByID(1).Comments)
             End Sub)
