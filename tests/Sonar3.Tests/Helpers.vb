@@ -77,6 +77,9 @@ Friend Class ProgramProcess
     ''' </summary>
     Public Sub New(ByVal Config As String, ByVal ParamArray Args() As String)
         Me.Config = Config
+        Dim Ini As String = Path.Combine(Config, "Sonar3", "Sonar3.ini")
+        Directory.CreateDirectory(Path.GetDirectoryName(Ini))
+        If Not File.Exists(Ini) Then File.WriteAllText(Ini, "UpdateSite=" & UpdateSite.Address & vbLf)
         Dim Exe As String = GetType(Sonar3.frmMain).Assembly.Location
         Dim Info As New ProcessStartInfo("mono", String.Join(" ", {Exe}.Concat(Args).Select(Function(A) """" & A & """"))) With {.UseShellExecute = False}
         Info.EnvironmentVariables("XDG_CONFIG_HOME") = Config
