@@ -32,8 +32,12 @@ Namespace Globals
         Private mvarLogFile As String = Path.Combine(Path.GetTempPath(), "log.txt")
 
         Public Sub AddAction(ByVal Text As String, Optional ByVal Method As MethodBase = Nothing)
-            Actions.Add(Format(Now, "yyyy-MM-dd HH:mm:ss") & " " & If(Method Is Nothing, "", Method.Name & ": ") & Text)
+            Actions.Add(Stamped(If(Method Is Nothing, "", Method.Name & ": ") & Text))
         End Sub
+
+        Private Shared Function Stamped(ByVal Text As String) As String
+            Return Format(Now, "yyyy-MM-dd HH:mm:ss") & " " & Text
+        End Function
 
         Public Sub AddAction(ByVal ex As Exception, ByVal Method As MethodBase)
             AddAction(ex.Message, Method)
@@ -41,7 +45,7 @@ Namespace Globals
 
         Public Sub LogEvent(ByVal Text As String)
             Try
-                File.AppendAllText(mvarLogFile, Format(Now, "yyyy-MM-dd HH:mm:ss") & " " & Text & vbCrLf)
+                File.AppendAllText(mvarLogFile, Stamped(Text) & vbCrLf)
             Catch ex As Exception
             End Try
         End Sub
@@ -173,7 +177,7 @@ Namespace Globals
             For Each Row As ListViewItem In List.Items
                 Lines.Add(CsvLine(From S As ListViewItem.ListViewSubItem In Row.SubItems Select S.Text))
             Next
-            Return WriteForced(Filename, String.Join(vbCrLf, Lines) & vbCrLf, System.Text.Encoding.UTF8)
+            Return WriteUnicodeForced(Filename, String.Join(vbCrLf, Lines) & vbCrLf)
         End Function
 
         Private Function CsvLine(ByVal Fields As IEnumerable(Of String)) As String
