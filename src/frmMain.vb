@@ -968,6 +968,7 @@ L0:
                 Case eWithWhat.SoldWorks : Caption &= "SOLD works only."
                 Case eWithWhat.Notout : Caption &= "works not currently submitted."
                 Case eWithWhat.waiting : Caption &= "works under submission."
+                Case eWithWhat.Trunked : Caption &= "trunked works."
             End Select
 
             HS.AddCentered(Caption)
@@ -1037,7 +1038,7 @@ L0:
             FPos = ListView1.FocusedItem.Index
             ViewWork()
             FillList(CurrentStyle)
-            If ListView1.Items.Count > 0 Then ListView1.FocusedItem = ListView1.Items(FPos)
+            If FPos < ListView1.Items.Count Then ListView1.FocusedItem = ListView1.Items(FPos)
         End If
 
     End Sub

@@ -588,6 +588,7 @@ Partial Class frmWork
         Me.picThumbnail.Location = New System.Drawing.Point(346, 18)
         Me.picThumbnail.Name = "picThumbnail"
         Me.picThumbnail.Size = New System.Drawing.Size(220, 267)
+        Me.picThumbnail.SizeMode = System.Windows.Forms.PictureBoxSizeMode.StretchImage
         Me.picThumbnail.TabIndex = 0
         Me.picThumbnail.TabStop = false
         '

@@ -99,6 +99,10 @@ Public Class FileJobTests
                 Assert.Contains("Status of works under submission.", Html)
                 Assert.Contains("<td style="""">The Long Night</td><td style="""">&gt; Sent to Blue Pencil Review", Html)
                 Assert.DoesNotContain("Glass Harbour", Html)
+                Main.cmbFilter.SelectedIndex = 4
+                Main.PrintListToolStripMenuItem.PerformClick()
+                Assert.Equal({Report, Report}, Opened(2))
+                Assert.Contains("Status of trunked works.", File.ReadAllText(Report))
             End Sub)
     End Sub
 

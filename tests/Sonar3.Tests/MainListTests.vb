@@ -11,6 +11,13 @@ Public Class MainListTests
                 OpenProject(Sample())
                 Main.cmbFilter.SelectedIndex = 2
                 Assert.Equal({"Glass Harbour", "Quiet Hours"}, Rows(Main.ListView1))
+                Answer(Of frmWork)(Sub(W)
+                                       Raise(W.chkTrunk, "OnClick", EventArgs.Empty)
+                                       W.cmdSave.PerformClick()
+                                       W.cmdExit.PerformClick()
+                                   End Sub)
+                DoubleClickRow(Main.ListView1, "Quiet Hours")
+                Assert.Equal({"Glass Harbour"}, Rows(Main.ListView1))
                 Main.cmbFilter.SelectedIndex = 0
                 Raise(Main.ListView1, "OnColumnClick", New ColumnClickEventArgs(0))
                 Assert.Equal({"The Long Night", "Quiet Hours", "Old Bones", "Glass Harbour"}, Rows(Main.ListView1))

@@ -84,7 +84,9 @@ Public Class WorkJobTests
         Run(Sub()
                 Dim Proj As String = OpenProject(Sample())
                 Dim Picture As String = NewFile(".png")
-                Using Bmp As New Drawing.Bitmap(40, 30)
+                Using Bmp As New Drawing.Bitmap(1600, 1200), G As Drawing.Graphics = Drawing.Graphics.FromImage(Bmp)
+                    G.Clear(Drawing.Color.White)
+                    G.FillRectangle(Drawing.Brushes.Red, 800, 600, 800, 600)
                     Bmp.Save(Picture, Drawing.Imaging.ImageFormat.Png)
                 End Using
                 Answer(Of frmWork)(Sub(W)
@@ -92,7 +94,13 @@ Public Class WorkJobTests
                                        W.cmdChoosePic.PerformClick()
                                    End Sub)
                 AnswerFile(Picture)
+                Dim Corner As Drawing.Color
                 Answer(Of frmWork)(Sub(W)
+                                       ' A large picture is drawn whole in the box: its lower right quarter is red.
+                                       Using Shot As New Drawing.Bitmap(W.picThumbnail.Width, W.picThumbnail.Height)
+                                           W.picThumbnail.DrawToBitmap(Shot, New Drawing.Rectangle(Drawing.Point.Empty, Shot.Size))
+                                           Corner = Shot.GetPixel(Shot.Width * 3 \ 4, Shot.Height * 3 \ 4)
+                                       End Using
                                        W.TabControl1.SelectedTab = W.TabPage3
                                        W.txtFilename.Text = Proj
                                        W.cmdOpenFile.PerformClick()
@@ -109,6 +117,7 @@ Public Class WorkJobTests
                 Dim Copy As String = Path.Combine(Path.GetDirectoryName(Proj), "Images", Path.GetFileName(Picture))
                 Assert.True(File.Exists(Copy))
                 Assert.Equal(Copy, cProject.WorkByID(2).ImageFile)
+                Assert.Equal(Drawing.Color.Red.ToArgb(), Corner.ToArgb())
                 Assert.Equal({Proj}, Opened())
                 Assert.Equal({"File not found"}, Messages)
             End Sub)
