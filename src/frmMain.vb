@@ -827,6 +827,9 @@ L0:
                     li.SubItems.Add("No works matching filter '" & cmbFilter.Text & "'")
                 End If
             End If
+            ' Blank Sale and Published cells, which PrintList reads from every row.
+            li.SubItems.Add("")
+            li.SubItems.Add("")
         End If
 
         ListView1.EndUpdate()
@@ -1272,6 +1275,7 @@ L0:
         If Not cFile.ReadUnicodeForced(Filename, ProjectXML) Then
             LoadProj = False
             cLog.AddAction("Unable to load project file!")
+            cSubs.NormalMouse()
             Exit Function
         End If
         LoadProj = cProject.CreateFromXML(ProjectXML)
@@ -1292,8 +1296,8 @@ L0:
         Exit Function
 L0:
         cLog.AddAction(Err.Description, Reflection.MethodBase.GetCurrentMethod)
-        Resume Next
         LoadProj = False
+        Resume Next
     End Function
 
     Public ReadOnly Property LatestBackupFile() As String

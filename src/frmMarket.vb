@@ -193,6 +193,7 @@ EH:
 			
 		Catch ex As Exception
 			
+			cLog.AddAction(ex, Reflection.MethodBase.GetCurrentMethod)
 			
 		End Try
 		
@@ -220,6 +221,8 @@ EH:
 		Else
 			
 			cProject.AddMarket(NewMarket)
+			Editing = True
+			CurrentID = NewMarket.IDCode
 			
 		End If
 		
@@ -541,7 +544,7 @@ EH:
                 DisplayDate = s.Dateback
                 DisplayLine = "< Returned '" & Trim(wk.Title) & "' on " & cDateSubs.ShortFormatDate(s.Dateback) & " [" & CStr(DaysOut) & " days]"
 
-            ElseIf s.Sale = True And s.Dateback <> #12/29/1899# Then
+            ElseIf s.Sale = True And s.Dateback > #12/30/1899# Then
 
                 ' Item was sold
 

@@ -182,7 +182,7 @@ ErrorTrap:
 			Exit Sub
 		End If
 
-		If cmbWorkTitle.Items.Count = 0 Then
+		If cProject.WorkCount = 0 Then
 			MsgBox("Please add an item to the database before you attempt to add a submission")
 			Exit Sub
 		End If
@@ -213,6 +213,8 @@ ErrorTrap:
 			cProject.UpdateSub(Sub_Renamed)
 		Else
 			cProject.AddSub(Sub_Renamed)
+			Editing = True
+			CurrentID = Sub_Renamed.IDCode
 		End If
 
 		' Raised after the record is stored so the owner can persist the project.

@@ -286,6 +286,7 @@ L0:
         lblStatus.Text = "Total subs: " & CStr(cProject.SubCount())
         Exit Sub
 L0:
+        cLog.AddAction(Err.Description, System.Reflection.MethodBase.GetCurrentMethod)
         Resume Next
     End Sub
 

@@ -142,6 +142,8 @@ DbgSJ_keep:
             Call cProject.UpdateWork(cTempWork)
         Else
             Call cProject.AddWork(cTempWork)
+            Editing = True
+            CurrentID = cTempWork.IDCode
         End If
         RaiseEvent SaveProject()
         ' After saving the form stays open with Save hidden until the next edit.
@@ -356,6 +358,7 @@ DbgSJ_keep:
         ListView1.EndUpdate()
         Exit Sub
 DbgSJ_keep:
+        Call cLog.AddAction(Err.Description, System.Reflection.MethodBase.GetCurrentMethod)
         Resume Next
     End Sub
 
@@ -421,9 +424,10 @@ DbgSJ_keep:
         Dim TempImage As PictureBox
         Dim Ratio As Single
         TempImage = New PictureBox
-        ' The old image is cleared before the early exits, so a work without an image never shows
-        ' the previous work's picture.
+        ' The old image and its path are cleared before the early exits, so a work without an image
+        ' never shows or saves the previous work's picture.
         picThumbnail.Image = Nothing
+        picThumbnail.Tag = Nothing
         If cFile.FileOnly(ImageFile) = "" Then Exit Sub
         ImageFile = IO.Path.Combine(ImageFolder, ImageFile)
         If cFile.FileExists(ImageFile) = False Then Exit Sub

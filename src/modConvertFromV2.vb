@@ -19,6 +19,8 @@ Module modConvertFromV2
 		Number = 0
 
 		Number = Number + ByteArray(NumBytes)
+		' A single byte is byte 0 as well, so it carries the sign.
+		If NumBytes = 0 And ByteArray(0) > 127 And Not Unsigned_Renamed Then Number = Number - 256
 
 		' Each step left multiplies the weight by 256. Only byte 0 is treated as two's complement.
 		For idx = NumBytes - 1 To 0 Step -1

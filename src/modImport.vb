@@ -13,10 +13,10 @@ Module modImport
 		Dim MarketTitleField As Integer = -1
 		Dim WorkTitleField As Integer = -1
 		Dim DateSentField As Integer = -1
-		Dim DateBackField As Integer
-		Dim SaleField As Integer
-		Dim StoryCommentField As Integer
-		Dim SubCommentField As Integer
+		Dim DateBackField As Integer = -1
+		Dim SaleField As Integer = -1
+		Dim StoryCommentField As Integer = -1
+		Dim SubCommentField As Integer = -1
 		Dim NewMarket As clsMarket
 		Dim NewWork As clsWork
 		Dim NewSub As clsSub
@@ -96,6 +96,11 @@ Module modImport
                     Fields(Idx2) = Trim(Fields(Idx2))
                 Next
                 LineNum = Idx + 1
+                If Fields.Length <= Math.Max(MarketTitleField, WorkTitleField) Then
+                    ErrorsFound = True
+                    cLog.AddAction(ImportLines(Idx) & " doesn't have enough fields on the line. Submission NOT added.")
+                    Continue For
+                End If
 
                 'if non-valid field, create the data...
                 SubDay = cProject.MarketIDByTitle(Fields(MarketTitleField))
@@ -139,7 +144,7 @@ Module modImport
                         .Words = 0
                         .Genre = ""
                         .Trunked = False
-                        If StoryCommentField Then
+                        If StoryCommentField <> NOT_FOUND Then
                             ' Each optional column is checked against the line length. A short
                             ' line logs the raw text and sets ErrorsFound, but the record is still
                             ' added without that value.
@@ -162,7 +167,7 @@ Module modImport
                 With NewSub
                     .MarketID = SubDay
                     .WorkID = WorkDay
-                    If SubCommentField > 0 Then
+                    If SubCommentField <> NOT_FOUND Then
                         If Fields.Length > SubCommentField Then
                             .Comments = Fields(SubCommentField)
                         Else
@@ -171,7 +176,7 @@ Module modImport
                             .Comments = ""
                         End If
                     End If
-                    If DateBackField > 0 Then
+                    If DateBackField <> NOT_FOUND Then
                         If Fields.Length > DateBackField Then
                             ' A date back that won't parse is ignored without logging.
                             If IsDate(Fields(DateBackField)) = True Then
@@ -201,7 +206,7 @@ Module modImport
                     ' A date sent that won't parse falls back to a valid date back, then to today.
                     If Fields.Length > DateSentField Then
                         If Not IsDate(Fields(DateSentField)) Then
-                            If Fields.Length > DateBackField Then
+                            If DateBackField <> NOT_FOUND And Fields.Length > DateBackField Then
                                 If IsDate(Fields(DateBackField)) = True Then
                                     Fields(DateSentField) = Fields(DateBackField)
                                 Else

@@ -21,6 +21,8 @@ Public Class MarketJobTests
                                          M.txtAddress3.Text = "LS1 1AA"
                                          M.txtAddress4.Text = "UK"
                                          M.cmdSave.PerformClick()
+                                         M.txtPhone.Text = "555 0100"
+                                         M.cmdSave.PerformClick()
                                          M.cmdExit.PerformClick()
                                      End Sub)
                 Main.mnuAddMarket_Click(Nothing, Nothing)
@@ -28,6 +30,8 @@ Public Class MarketJobTests
                 Dim Added As LibSonar.clsMarket = cProject.MarketByID(3)
                 Assert.Equal({"Cinder Press", "Cy Hale"}, {Added.Title, Added.Editor})
                 Assert.Equal({"1 High St", "Leeds", "LS1 1AA", "UK"}, Enumerable.Range(1, 4).Select(Function(I) Added.Address(I)))
+                Assert.Equal("555 0100", Added.Phone)
+                Assert.Null(cProject.MarketByID(4))
             End Sub)
     End Sub
 

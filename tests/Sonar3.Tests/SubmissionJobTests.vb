@@ -26,6 +26,8 @@ Public Class SubmissionJobTests
                 Answer(Of frmSubEntry)(Sub(S)
                                            S.chkSale.Checked = True
                                            S.txtPayment.Text = "12.50"
+                                           S.txtComments.Text = "Acceptance"
+                                           S.cmdSave.PerformClick()
                                            S.txtComments.Text = "Acceptance letter"
                                            S.cmdSave.PerformClick()
                                            S.cmdExit.PerformClick()
@@ -38,12 +40,13 @@ Public Class SubmissionJobTests
                 Assert.Equal({True, False}, {N.Sale, N.Published})
                 Assert.Equal(12.5D, N.Payment)
                 Assert.Equal("Acceptance letter", N.Comments)
+                Assert.Equal(5, cProject.SubCount)
                 Assert.StartsWith("$ Sold to Aurora Magazine on ", Main.ListView1.Items(2).SubItems(2).Text)
             End Sub)
     End Sub
 
     <Fact>
-    Sub AReplyBeforeTheDateSentIsRefused()
+    Sub SaveRefusesAReplyBeforeTheDateSentAndAProjectWithoutWorks()
         Run(Sub()
                 OpenProject(Sample())
                 Dim Refused As Integer
@@ -64,6 +67,17 @@ Public Class SubmissionJobTests
                 Assert.Equal({"Response date must be later than submission date"}, Messages)
                 Assert.Equal(4, Refused)
                 Assert.Equal(#4/1/2026#, cProject.SubByID(5).Dateback)
+                Dim NoWorks As New clsProject
+                NoWorks.AddMarket(New clsMarket With {.Title = "Aurora Magazine"})
+                OpenProject(NoWorks)
+                Answer(Of frmSubEntry)(Sub(S)
+                                           S.cmdSave.PerformClick()
+                                           S.cmdExit.PerformClick()
+                                       End Sub)
+                AnswerMessage()
+                Main.mnuAddSub_Click(Nothing, Nothing)
+                Assert.Equal("Please add an item to the database before you attempt to add a submission", Messages.Last())
+                Assert.Equal(0, cProject.SubCount)
             End Sub)
     End Sub
 

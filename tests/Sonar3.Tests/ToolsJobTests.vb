@@ -39,10 +39,11 @@ Public Class ToolsJobTests
         Run(Sub()
                 OpenProject(New clsProject)
                 Dim Csv As String = NewFile(".csv")
-                File.WriteAllText(Csv, "WorkTitle,MarketTitle,DateSent,DateBack,SALE , WorkComment,SubComment" & vbCrLf &
-                                  "Alpha,Aurora,2026-01-05,2026-02-05,Y,first draft,took a month" & vbCrLf &
-                                  "Beta,Blue,soon,2026-03-03" & vbCrLf &
-                                  "Gamma,Aurora,unknown,never,N,," & vbCrLf & vbCrLf)
+                File.WriteAllText(Csv, "SubComment,WorkTitle,MarketTitle,DateSent,DateBack,SALE , WorkComment" & vbCrLf &
+                                  "took a month,Alpha,Aurora,2026-01-05,2026-02-05,Y,first draft" & vbCrLf &
+                                  ",Beta,Blue,soon,2026-03-03" & vbCrLf &
+                                  ",Delta" & vbCrLf &
+                                  ",Gamma,Aurora,unknown,never,N," & vbCrLf & vbCrLf)
                 AnswerMessage()
                 Assert.True(ImportSubs(Csv))
                 Assert.Equal({"3 submissions imported, with errors. Please view the log file for details."}, Messages)
@@ -57,8 +58,10 @@ Public Class ToolsJobTests
                 Assert.Equal({1, 2, 1}, {A.MarketID, B.MarketID, C.MarketID})
                 Assert.Equal({Path.Combine(DataFolder, "log.txt")}, Opened())
                 Dim Log As String = File.ReadAllText(Path.Combine(DataFolder, "log.txt"))
-                Assert.Contains("Beta,Blue,soon,2026-03-03 doesn't have enough fields on the line. Sale/no sale skipped.", Log)
-                Assert.Contains("Beta,Blue,soon,2026-03-03 doesn't have enough fields on the line. Sub comment skipped.", Log)
+                Assert.Contains(",Beta,Blue,soon,2026-03-03 doesn't have enough fields on the line. Sale/no sale skipped.", Log)
+                Assert.Contains(",Beta,Blue,soon,2026-03-03 doesn't have enough fields on the line. Work comment skipped.", Log)
+                Assert.Contains(",Delta doesn't have enough fields on the line. Submission NOT added.", Log)
+                Assert.Equal(-1, cProject.WorkIDByTitle("Delta"))
             End Sub)
     End Sub
 

@@ -18,12 +18,15 @@ Public Class WorkJobTests
                                        W.txtTitle.Text = "Bright Water"
                                        W.txtWords.Text = "1200"
                                        W.cmdSave.PerformClick()
+                                       W.txtWords.Text = "1250"
+                                       W.cmdSave.PerformClick()
                                        W.cmdExit.PerformClick()
                                    End Sub)
                 Main.mnuAddWork_Click(Nothing, Nothing)
                 Assert.Equal({"You must enter a title!"}, Messages)
                 Dim Work As LibSonar.clsWork = cProject.WorkByID(5)
-                Assert.Equal({"Bright Water", "1200", "Fantasy"}, {Work.Title, Work.Words, Work.Genre})
+                Assert.Equal({"Bright Water", "1250", "Fantasy"}, {Work.Title, Work.Words, Work.Genre})
+                Assert.Equal(5, cProject.WorkCount)
                 Assert.Contains("Bright Water", Rows(Main.ListView1))
             End Sub)
     End Sub
