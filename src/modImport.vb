@@ -10,23 +10,22 @@ Module modImport
 	''' </summary>
 	Public Function ImportSubs(ByVal Filename As String) As Boolean
 
-		Dim MarketTitleField As Integer = -1
-		Dim WorkTitleField As Integer = -1
-		Dim DateSentField As Integer = -1
-		Dim DateBackField As Integer = -1
-		Dim SaleField As Integer = -1
-		Dim StoryCommentField As Integer = -1
-		Dim SubCommentField As Integer = -1
+		Dim MarketTitleField As Integer = NOT_FOUND
+		Dim WorkTitleField As Integer = NOT_FOUND
+		Dim DateSentField As Integer = NOT_FOUND
+		Dim DateBackField As Integer = NOT_FOUND
+		Dim SaleField As Integer = NOT_FOUND
+		Dim StoryCommentField As Integer = NOT_FOUND
+		Dim SubCommentField As Integer = NOT_FOUND
 		Dim NewMarket As clsMarket
 		Dim NewWork As clsWork
 		Dim NewSub As clsSub
-		Dim SubDay As Integer
-		Dim WorkDay As Integer
+		Dim MarketID As Integer
+		Dim WorkID As Integer
 		Dim DateToday As Date
 		Dim Fields() As String
         Dim strData As String = ""
         Dim ErrorsFound As Boolean
-        Dim ImportFile As String
         Dim ImportLines() As String
         Dim LineNum As Integer
         Dim Idx As Integer
@@ -36,9 +35,8 @@ Module modImport
         ImportSubs = False
 
         cFile.LoadTextFile(Filename, strData, False)
-        ImportFile = strData
         ' Lines end in CR LF or in a bare line feed.
-        ImportLines = Split(Replace(ImportFile, vbCrLf, vbLf), vbLf)
+        ImportLines = Split(Replace(strData, vbCrLf, vbLf), vbLf)
 
         'check which column fields marked
         Fields = Split(ImportLines(0), ",")
@@ -103,13 +101,12 @@ Module modImport
                 End If
 
                 'if non-valid field, create the data...
-                SubDay = cProject.MarketIDByTitle(Fields(MarketTitleField))
-                ' SubDay holds the market ID and WorkDay the work ID; each is NOT_FOUND when no
-                ' record has that title.
-                WorkDay = cProject.WorkIDByTitle(Fields(WorkTitleField))
+                MarketID = cProject.MarketIDByTitle(Fields(MarketTitleField))
+                ' Each ID is NOT_FOUND when no record has that title.
+                WorkID = cProject.WorkIDByTitle(Fields(WorkTitleField))
 
                 'new market
-                If SubDay = NOT_FOUND Then
+                If MarketID = NOT_FOUND Then
                     ' A new market gets only the title from the file; every other field starts
                     ' blank.
                     NewMarket = New clsMarket
@@ -130,12 +127,12 @@ Module modImport
                     End With
                     cProject.AddMarket(NewMarket)
                     ' The submission uses whatever IDCode the market holds after AddMarket.
-                    SubDay = NewMarket.IDCode
+                    MarketID = NewMarket.IDCode
                     NewMarket = Nothing
                 End If
 
                 'new work
-                If WorkDay = NOT_FOUND Then
+                If WorkID = NOT_FOUND Then
                     NewWork = New clsWork
 
                     With NewWork
@@ -157,7 +154,7 @@ Module modImport
                         End If
                     End With
                     cProject.AddWork(NewWork)
-                    WorkDay = NewWork.IDCode
+                    WorkID = NewWork.IDCode
                     NewWork = Nothing
                 End If
 
@@ -165,8 +162,8 @@ Module modImport
                 NewSub = New clsSub
 
                 With NewSub
-                    .MarketID = SubDay
-                    .WorkID = WorkDay
+                    .MarketID = MarketID
+                    .WorkID = WorkID
                     If SubCommentField <> NOT_FOUND Then
                         If Fields.Length > SubCommentField Then
                             .Comments = Fields(SubCommentField)
@@ -190,7 +187,7 @@ Module modImport
                     .Sale = False
                     .Payment = 0
                     .Published = False
-                    If SaleField <> -1 Then
+                    If SaleField <> NOT_FOUND Then
                         If Fields.Length > SaleField Then
                             ' "Y" in any case, or exactly "True" or "-1", means a sale; anything
                             ' else is no sale.
