@@ -206,15 +206,15 @@ ErrorTrap:
 		End If
 
 		'Save it
-		Dim Sub_Renamed As clsSub = FormToData()
+		Dim Submission As clsSub = FormToData()
 
 		' Either editing mode updates the existing record; only a new entry is added.
 		If Editing Or LimitedEditing Then
-			cProject.UpdateSub(Sub_Renamed)
+			cProject.UpdateSub(Submission)
 		Else
-			cProject.AddSub(Sub_Renamed)
+			cProject.AddSub(Submission)
 			Editing = True
-			CurrentID = Sub_Renamed.IDCode
+			CurrentID = Submission.IDCode
 		End If
 
 		' Raised after the record is stored so the owner can persist the project.
@@ -339,16 +339,16 @@ ErrorTrap:
 
 		On Error GoTo ErrorTrap
 
-		Dim Sub_Renamed As clsSub = cProject.SubByID(SubID)
+		Dim Submission As clsSub = cProject.SubByID(SubID)
 
 		'Get info from the clsSub object and put it into the form
 		'========================================================
-		txtComments.Text = Sub_Renamed.Comments	'get the comment 
+		txtComments.Text = Submission.Comments	'get the comment 
 
-		MarketID = Sub_Renamed.MarketID
+		MarketID = Submission.MarketID
 		MarketTitle = cProject.MarketByID(MarketID).Title
 
-		WorkID = Sub_Renamed.WorkID
+		WorkID = Submission.WorkID
 		WorkTitle = cProject.WorkByID(WorkID).Title
 
 		For Ctr = 0 To cmbMarkets.Items.Count - 1	'get market 
@@ -369,25 +369,25 @@ ErrorTrap:
 			End If
 		Next
 
-		lblSubDate.Text = cDateSubs.ShortFormatDate(Sub_Renamed.DateSent)	'get sub date   
-		txtPayment.Text = Format(Sub_Renamed.Payment, "0.00")
+		lblSubDate.Text = cDateSubs.ShortFormatDate(Submission.DateSent)	'get sub date   
+		txtPayment.Text = Format(Submission.Payment, "0.00")
 
 		' Both a stored -1 and a stored 0 count as no response here, so the response label keeps
 		' today's date from SetupForm.
-		If Sub_Renamed.Dateback > System.DateTime.FromOADate(0) Then		'get response date   
-			lblResponseDate.Text = cDateSubs.ShortFormatDate(Sub_Renamed.Dateback)
+		If Submission.Dateback > System.DateTime.FromOADate(0) Then		'get response date   
+			lblResponseDate.Text = cDateSubs.ShortFormatDate(Submission.Dateback)
 			chkResponse.CheckState = System.Windows.Forms.CheckState.Checked
 		Else
 			chkResponse.CheckState = System.Windows.Forms.CheckState.Unchecked
 		End If
 
-		If Sub_Renamed.Published Then
+		If Submission.Published Then
 			chkPublished.CheckState = System.Windows.Forms.CheckState.Checked
 		Else
 			chkPublished.CheckState = System.Windows.Forms.CheckState.Unchecked
 		End If
 
-		If Sub_Renamed.Sale Then
+		If Submission.Sale Then
 			chkSale.CheckState = System.Windows.Forms.CheckState.Checked
 		Else
 			chkSale.CheckState = System.Windows.Forms.CheckState.Unchecked
@@ -408,40 +408,40 @@ ErrorTrap:
 
 		On Error GoTo ErrorTrap
 
-		Dim Sub_Renamed As New clsSub
+		Dim Submission As New clsSub
 		' A new entry has CurrentID -1, so its IDCode is left at the clsSub default.
-		If CurrentID > 0 Then Sub_Renamed.IDCode = CurrentID
-		Sub_Renamed.Comments = ""	'not sure why I need this?
+		If CurrentID > 0 Then Submission.IDCode = CurrentID
+		Submission.Comments = ""	'not sure why I need this?
 		If chkResponse.CheckState = System.Windows.Forms.CheckState.Unchecked Then
 			' An unchecked response is stored as OADate -1; DataToForm reads anything not after
 			' OADate 0 as no response.
-			Sub_Renamed.Dateback = System.DateTime.FromOADate(-1)
+			Submission.Dateback = System.DateTime.FromOADate(-1)
 		Else
-			Sub_Renamed.Dateback = DateValue(lblResponseDate.Text)
+			Submission.Dateback = DateValue(lblResponseDate.Text)
 		End If
 
 		If chkPublished.CheckState = System.Windows.Forms.CheckState.Checked Then
-			Sub_Renamed.Published = True
+			Submission.Published = True
 		Else
-			Sub_Renamed.Published = False
+			Submission.Published = False
 		End If
 
 		If chkSale.CheckState = System.Windows.Forms.CheckState.Checked Then
-			Sub_Renamed.Sale = True
+			Submission.Sale = True
 		Else
-			Sub_Renamed.Sale = False
+			Submission.Sale = False
 		End If
 
 		' Val reads only the leading number with a period as decimal point: "12.50" gives 12.5,
 		' "50abc" gives 50 and "$50" gives 0.
-		Sub_Renamed.Payment = Val(txtPayment.Text)
-		Sub_Renamed.DateSent = DateValue(lblSubDate.Text)
+		Submission.Payment = Val(txtPayment.Text)
+		Submission.DateSent = DateValue(lblSubDate.Text)
 
-		Sub_Renamed.MarketID = CType(cmbMarkets.SelectedItem, clsMarket).IDCode
-		Sub_Renamed.WorkID = cProject.WorkIDByTitle(cmbWorkTitle.Items(cmbWorkTitle.SelectedIndex).ToString)
-		Sub_Renamed.Comments = txtComments.Text
+		Submission.MarketID = CType(cmbMarkets.SelectedItem, clsMarket).IDCode
+		Submission.WorkID = cProject.WorkIDByTitle(cmbWorkTitle.Items(cmbWorkTitle.SelectedIndex).ToString)
+		Submission.Comments = txtComments.Text
 
-		FormToData = Sub_Renamed
+		FormToData = Submission
 
 		Exit Function
 ErrorTrap:
