@@ -502,7 +502,7 @@ L0:
             ' Cancelling the name prompt returns "" and nothing is imported.
             If ProjFilename <> "" Then
                 cSubs.BusyMouse()
-                Dim Result As Boolean = ImportSonar2(cFile.PathOnly(WorksDat), ProjFilename)
+                ImportSonar2(cFile.PathOnly(WorksDat), ProjFilename)
                 FillList(cmbFilter.SelectedIndex)
             End If
         End If
@@ -634,7 +634,7 @@ L0:
         cWWW.WebSiteVisit("http://www.quillworks.example/Articles.html?Sonar" & LibSpacejockWin.App.App.Version())
     End Sub
 
-    Private Sub Timer3_Tick(eventSender As System.Object, eventArgs As System.EventArgs) Handles TimerUpdate.Tick
+    Private Sub TimerUpdate_Tick(eventSender As System.Object, eventArgs As System.EventArgs) Handles TimerUpdate.Tick
         ' Disabled first so this check runs once per session.
         TimerUpdate.Enabled = False
         ' When automatic checks are off nothing happens. Otherwise the check runs only when
@@ -855,7 +855,6 @@ L0:
     ''' widths. ReadColumnSettings in frmMain_Load runs later and can override all of them.
     ''' </summary>
     Private Sub SetupGrid()
-        Dim i As Integer
         On Error GoTo L0
         ListView1.Columns.Item(0).Width = 260
         ListView1.Columns.Item(1).Width = 140
@@ -1372,7 +1371,6 @@ L0:
         FilesToBackup.Add(ProjectFile, Nothing, Nothing, Nothing)
         FilesToBackup.Add(SETTINGS_FILE, Nothing, Nothing, Nothing)
         FilesToBackup.Add(cLog.CurrentLogFilename, Nothing, Nothing, Nothing)
-        cFile.PathOnly(ProjectFile)
         cFile.MkMissingDir(AutobackupFolder(DataPath))
         ' The name starts with the abbreviated weekday, as in "Mon Automatic backup of
         ' Novel.zip". Names therefore repeat each week, giving at most seven distinct names
@@ -1459,7 +1457,7 @@ L0:
             NewSub.Comments = cHtml.ByteArrayToString(CommentBytes)
             NewSub.DateSent = SentDate
             NewSub.Dateback = BackDate
-            NewSub.Payment = CDbl(SubPayment)
+            NewSub.Payment = SubPayment
             NewSub.MarketID = MarketID
             NewSub.Published = SubPublished
             NewSub.Sale = SubSale
