@@ -23,20 +23,20 @@ Public Class frmWork
     Private CurrentID As Integer
 
     Public Sub AddWork()
-        On Error GoTo DbgSJ_keep
+        On Error GoTo ErrorTrap
         Editing = False
         CurrentID = -1
         SetupForm()
         ' Blocks until Exit hides the form.
         Me.ShowDialog()
         Exit Sub
-DbgSJ_keep:
+ErrorTrap:
         Call cLog.AddAction(Err.Description, System.Reflection.MethodBase.GetCurrentMethod)
         Resume Next
     End Sub
 
     Public Sub DeleteWork(IDCode As Integer)
-        On Error GoTo DbgSJ_keep
+        On Error GoTo ErrorTrap
 
         Dim Response As Integer
         DataToForm(IDCode)
@@ -45,22 +45,22 @@ DbgSJ_keep:
         MakeClean()
         ' Shown modeless so the work being deleted is visible behind the confirmation box.
         Show()
-        Response = CInt(MsgBox("Are you sure you wish to delete this work?" & vbCr & _
-                "(All submissions for the work will go as well)", MsgBoxStyle.OkCancel))
+        Response = MsgBox("Are you sure you wish to delete this work?" & vbCr & _
+                "(All submissions for the work will go as well)", MsgBoxStyle.OkCancel)
         Hide()
-        ' A result of 1 is OK. Cancel or closing the box keeps the work.
-        If Response = 1 Then
+        ' Cancel or closing the box keeps the work.
+        If Response = MsgBoxResult.Ok Then
             Call DeleteIt(IDCode)
             Call MsgBox("Work deleted", MsgBoxStyle.OkOnly)
         End If
         Exit Sub
-DbgSJ_keep:
+ErrorTrap:
         Call cLog.AddAction(Err.Description, System.Reflection.MethodBase.GetCurrentMethod)
         Resume Next
     End Sub
 
     Public Sub EditWork(IDCode As Integer)
-        On Error GoTo DbgSJ_keep
+        On Error GoTo ErrorTrap
         Editing = True
         CurrentID = IDCode
         DataToForm(IDCode)
@@ -69,7 +69,7 @@ DbgSJ_keep:
         MakeClean()
         Me.ShowDialog()
         Exit Sub
-DbgSJ_keep:
+ErrorTrap:
         Call cLog.AddAction(Err.Description, System.Reflection.MethodBase.GetCurrentMethod)
         Resume Next
     End Sub
@@ -79,7 +79,7 @@ DbgSJ_keep:
     End Sub
 
     Private Sub cmdAddSub_Click(eventSender As Object, eventArgs As EventArgs) Handles cmdAddSub.Click
-        On Error GoTo DbgSJ_keep
+        On Error GoTo ErrorTrap
         Dim CurrentWorkID As Integer
         Dim F As frmSubEntry
         ' A new work has no ID yet (CurrentID is -1), so submissions can only be added when
@@ -93,7 +93,7 @@ DbgSJ_keep:
             LoadSubs(CurrentWorkID)
         End If
         Exit Sub
-DbgSJ_keep:
+ErrorTrap:
         Call cLog.AddAction(Err.Description, System.Reflection.MethodBase.GetCurrentMethod)
         Resume Next
     End Sub
@@ -119,19 +119,19 @@ DbgSJ_keep:
     End Sub
 
     Private Sub cmdExit_Click(eventSender As Object, eventArgs As EventArgs) Handles cmdExit.Click
-        On Error GoTo DbgSJ_keep
+        On Error GoTo ErrorTrap
         If Dirty = True Then
             If MsgBox("You will lose all changes if you exit", MsgBoxStyle.OkCancel) = MsgBoxResult.Cancel Then Exit Sub
         End If
         Close()
         Exit Sub
-DbgSJ_keep:
+ErrorTrap:
         Call cLog.AddAction(Err.Description, System.Reflection.MethodBase.GetCurrentMethod)
         Resume Next
     End Sub
 
     Private Sub cmdSave_Click(eventSender As Object, eventArgs As EventArgs) Handles cmdSave.Click
-        On Error GoTo DbgSJ_keep
+        On Error GoTo ErrorTrap
         Dim cTempWork As clsWork
         If txtTitle.Text = "" Then
             Call MsgBox("You must enter a title!", MsgBoxStyle.OkOnly)
@@ -149,7 +149,7 @@ DbgSJ_keep:
         ' After saving the form stays open with Save hidden until the next edit.
         MakeClean()
         Exit Sub
-DbgSJ_keep:
+ErrorTrap:
         Call cLog.AddAction(Err.Description, System.Reflection.MethodBase.GetCurrentMethod)
         Resume Next
     End Sub
@@ -188,8 +188,8 @@ DbgSJ_keep:
 
     End Sub
 
-    Private Sub lstSubs_DoubleClick(eventSender As Object, eventArgs As EventArgs) Handles ListView1.DoubleClick
-        On Error GoTo DbgSJ_keep
+    Private Sub ListView1_DoubleClick(eventSender As Object, eventArgs As EventArgs) Handles ListView1.DoubleClick
+        On Error GoTo ErrorTrap
         Dim SubID As Integer
         Dim F As frmSubEntry
         If ListView1.FocusedItem Is Nothing Then
@@ -205,13 +205,13 @@ DbgSJ_keep:
             End If
         End If
         Exit Sub
-DbgSJ_keep:
+ErrorTrap:
         Call cLog.AddAction(Err.Description, System.Reflection.MethodBase.GetCurrentMethod)
         Resume Next
     End Sub
 
     Private Sub SetupForm()
-        On Error GoTo DbgSJ_keep
+        On Error GoTo ErrorTrap
         MakeClean()
         If Editing Then
             cmdAddSub.Visible = True
@@ -219,13 +219,13 @@ DbgSJ_keep:
             cmdAddSub.Visible = False
         End If
         Exit Sub
-DbgSJ_keep:
+ErrorTrap:
         Call cLog.AddAction(Err.Description, System.Reflection.MethodBase.GetCurrentMethod)
         Resume Next
     End Sub
 
     Private Sub DataToForm(IDCode As Integer)
-        On Error GoTo DbgSJ_keep
+        On Error GoTo ErrorTrap
         Dim cTempWork As clsWork
         cTempWork = cProject.WorkByID(IDCode)
         txtComments.Text = cTempWork.Comments
@@ -244,13 +244,13 @@ DbgSJ_keep:
         ' reset after loading.
         MakeClean()
         Exit Sub
-DbgSJ_keep:
+ErrorTrap:
         Call cLog.AddAction(Err.Description, System.Reflection.MethodBase.GetCurrentMethod)
         Resume Next
     End Sub
 
     Private Function FormToData() As clsWork
-        On Error GoTo DbgSJ_keep
+        On Error GoTo ErrorTrap
         Dim cTempWork As New clsWork
 
         ' The -1 set by AddWork leaves IDCode at the clsWork default.
@@ -271,7 +271,7 @@ DbgSJ_keep:
 
         FormToData = cTempWork
         Exit Function
-DbgSJ_keep:
+ErrorTrap:
         Call cLog.AddAction(Err.Description, System.Reflection.MethodBase.GetCurrentMethod)
         Resume Next
     End Function
@@ -287,7 +287,7 @@ DbgSJ_keep:
     End Sub
 
     Private Sub LoadSubs(WorkID As Integer)
-        On Error GoTo DbgSJ_keep
+        On Error GoTo ErrorTrap
         Dim cMainSub As clsSub
         Dim cMarket As clsMarket
         Dim cLabel As String
@@ -337,7 +337,7 @@ DbgSJ_keep:
                     Item.ForeColor = Color.DarkRed
                 End If
                 ' Every matching sub's Payment is added, whether or not it was a sale.
-                Earnings = CDec(Earnings + cMainSub.Payment)
+                Earnings = Earnings + cMainSub.Payment
             End If
         Next cMainSub
 
@@ -351,24 +351,24 @@ DbgSJ_keep:
             cmdDelSub.Enabled = False
         Else
             lblEarnings.Text = "Income: " & CType(IIf(Earnings = 0, "Nil", Format(Earnings, "0.00")), String)
-            lblSoldTimes.Text = "Sold: " & CType(IIf(SoldTimes = 1, "once", CType(SoldTimes, String) & " times"), String)
-            lblSubbed.Text = "Subbed: " & CType(IIf(SubbedTimes = 1, "once", CType(SubbedTimes, String) & " times"), String)
+            lblSoldTimes.Text = "Sold: " & CType(IIf(SoldTimes = 1, "once", SoldTimes & " times"), String)
+            lblSubbed.Text = "Subbed: " & CType(IIf(SubbedTimes = 1, "once", SubbedTimes & " times"), String)
             cmdDelSub.Enabled = True
         End If
         ListView1.EndUpdate()
         Exit Sub
-DbgSJ_keep:
+ErrorTrap:
         Call cLog.AddAction(Err.Description, System.Reflection.MethodBase.GetCurrentMethod)
         Resume Next
     End Sub
 
     Private Sub DeleteIt(WorkIDCode As Integer)
-        On Error GoTo DbgSJ_keep
+        On Error GoTo ErrorTrap
         ' The work is removed first and then every submission that refers to it.
         Call cProject.DeleteWorkByID(WorkIDCode)
         Call cProject.DeleteSubsBelongingToWork(WorkIDCode)
         Exit Sub
-DbgSJ_keep:
+ErrorTrap:
         Call cLog.AddAction(Err.Description, System.Reflection.MethodBase.GetCurrentMethod)
         Resume Next
     End Sub
@@ -405,7 +405,7 @@ DbgSJ_keep:
         If cFile.FolderExists(Folder) = False Then
             Folder = My.Computer.FileSystem.SpecialDirectories.MyDocuments
         End If
-        ImageFileToCopy = cFileSel.GetFile(Folder, "*.jpg;*.gif;*.bmp;*.png")
+        ImageFileToCopy = cFileSel.GetFile(Folder, ImageExtensions)
         If ImageFileToCopy <> "" Then
             ImageSource = IO.Path.Combine(ImageFolder, cFile.FileOnly(ImageFileToCopy))
             cFile.CopyFile(ImageFileToCopy, ImageSource)
@@ -420,7 +420,7 @@ DbgSJ_keep:
     End Function
 
     Public Sub DisplayImage(ByRef cProject As clsProject, ImageFile As String)
-        On Error GoTo DbgSJ_keep
+        On Error GoTo ErrorTrap
         Dim TempImage As PictureBox
         Dim Ratio As Single
         TempImage = New PictureBox
@@ -443,7 +443,7 @@ DbgSJ_keep:
         ' The image is fitted to the width first and shrunk to the height only when too tall. This
         ' keeps an 8 pixel margin top and bottom and 5 at the sides.
         If picThumbnail.Height > TabPage4.Height - 16 Then
-            picThumbnail.Height = CInt(TabPage4.Height - 16)
+            picThumbnail.Height = TabPage4.Height - 16
             picThumbnail.Width = CInt(picThumbnail.Height / Ratio)
         End If
         picThumbnail.Image = TempImage.Image
@@ -453,7 +453,7 @@ DbgSJ_keep:
         picThumbnail.Tag = ImageFile
         TempImage.Image = Nothing
         Exit Sub
-DbgSJ_keep:
+ErrorTrap:
         cLog.AddAction(Err.Description, System.Reflection.MethodBase.GetCurrentMethod)
         Resume Next
     End Sub
