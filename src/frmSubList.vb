@@ -20,7 +20,6 @@ Public Class frmSubList
 
         FillCombo()
         If cmbTitle.Items.Count > 0 Then
-            Dim Workid As Long = cProject.SubByIndex(cmbTitle.SelectedIndex + 1).IDCode
             FillSubGrid()
         End If
 
@@ -38,7 +37,6 @@ L0:
 
         If SuppressChange Then Exit Sub
         If cmbTitle.Items.Count > 0 Then
-            Dim Workid As Long = cProject.SubByIndex(cmbTitle.SelectedIndex + 1).IDCode
             FillSubGrid()
         End If
 
@@ -56,11 +54,11 @@ L0:
 
         If ListView1.FocusedItem Is Nothing Then Exit Sub
         'IDCode is in the tag
-        Dim lng As String = ListView1.FocusedItem.Tag
-        If lng > 0 Then
+        Dim SubID As String = ListView1.FocusedItem.Tag
+        If SubID > 0 Then
             ans = MsgBox("Are you sure you wish to delete this submission?", MsgBoxStyle.OkCancel)
             If ans = vbOK Then
-                cProject.DeleteSubByID(lng)
+                cProject.DeleteSubByID(SubID)
                 FillSubGrid()
             End If
         End If
@@ -205,7 +203,7 @@ L0:
 
     Private Sub FillSubGrid()
         On Error GoTo L0
-        Dim work As clsSub
+        Dim Submission As clsSub
         Dim market As clsMarket
         Dim thiswork As clsWork
         Dim linenumber As Integer
@@ -237,22 +235,22 @@ L0:
         ' Zero means no work or market was found, which leaves linenumber at 0 and produces the
         ' placeholder row.
         If IDCode <> 0 Then
-            For Each work In cProject.Subs
+            For Each Submission In cProject.Subs
 
                 'print submissions for this ID
                 'require that it be by work and requested work, or by market and request market
-                If (ByWork And (work.WorkID = IDCode)) Or ((Not ByWork) And (work.MarketID = IDCode)) Then
-                    market = cProject.MarketByID(work.MarketID)
-                    thiswork = cProject.WorkByID(work.WorkID)
+                If (ByWork And (Submission.WorkID = IDCode)) Or ((Not ByWork) And (Submission.MarketID = IDCode)) Then
+                    market = cProject.MarketByID(Submission.MarketID)
+                    thiswork = cProject.WorkByID(Submission.WorkID)
 
                     linenumber = linenumber + 1
-                    Daysout = NumDaysOut(work.DateSent, work.Dateback)
+                    Daysout = NumDaysOut(Submission.DateSent, Submission.Dateback)
                     If ByWork Then
                         'show by work
-                        EnterRow(linenumber, work.DateSent, Trim(market.Title), work.Dateback, work.Sale, work.IDCode, Daysout)
+                        EnterRow(linenumber, Submission.DateSent, Trim(market.Title), Submission.Dateback, Submission.Sale, Submission.IDCode, Daysout)
                     Else
                         'show by market
-                        EnterRow(linenumber, work.DateSent, Trim(thiswork.Title), work.Dateback, work.Sale, work.IDCode, Daysout)
+                        EnterRow(linenumber, Submission.DateSent, Trim(thiswork.Title), Submission.Dateback, Submission.Sale, Submission.IDCode, Daysout)
                     End If
                     market = Nothing
                     thiswork = Nothing
@@ -295,11 +293,6 @@ L0:
         On Error GoTo L0
         Dim lst As System.Windows.Forms.ListViewItem
         Dim kloop As Integer
-        Dim Yes As String
-        Dim No As String
-
-        Yes = "Yes"
-        No = "No"
 
 
         ' ISO dates make text order match date order when the list is sorted.
@@ -321,10 +314,10 @@ L0:
         End If
 
         If Sale Then
-            lst.SubItems(3).Text = Yes
+            lst.SubItems(3).Text = "Yes"
             lst.SubItems(3).ForeColor = Drawing.Color.DarkGreen
         Else
-            lst.SubItems(3).Text = No
+            lst.SubItems(3).Text = "No"
             lst.SubItems(3).ForeColor = Drawing.Color.DarkRed
         End If
 
@@ -332,7 +325,7 @@ L0:
 
         ' The submission ID is stored as text. Edit and Delete rely on Option Strict Off to
         ' compare it with numbers and pass it on.
-        lst.Tag = (CStr(IDCode))
+        lst.Tag = CStr(IDCode)
         Exit Sub
 L0:
         cLog.AddAction(Err.Description, System.Reflection.MethodBase.GetCurrentMethod)
