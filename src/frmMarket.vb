@@ -113,13 +113,13 @@ EH:
 			
 			' Lines are joined with CRLF, title first, with no trailing break. The result always
 			' holds at least four CRLF pairs, so SetText never gets an empty string.
-			sAddressString = txtTitle.Text & Chr(13) & Chr(10)
+			sAddressString = txtTitle.Text & vbCrLf
 			
-			sAddressString = sAddressString & txtAddress1.Text & Chr(13) & Chr(10)
+			sAddressString = sAddressString & txtAddress1.Text & vbCrLf
 			
-			sAddressString = sAddressString & txtAddress2.Text & Chr(13) & Chr(10)
+			sAddressString = sAddressString & txtAddress2.Text & vbCrLf
 			
-			sAddressString = sAddressString & txtAddress3.Text & Chr(13) & Chr(10)
+			sAddressString = sAddressString & txtAddress3.Text & vbCrLf
 			
 			sAddressString = sAddressString & txtAddress4.Text
 			
@@ -156,7 +156,7 @@ EH:
 		' Only a dirty form asks before discarding changes.
 		If Dirty Then
 			
-			result = MsgBox("You will lose all changes if you exit", MsgBoxStyle.OkCancel Or MsgBoxStyle.OkCancel)
+			result = MsgBox("You will lose all changes if you exit", MsgBoxStyle.OkCancel)
 			
 			If result = vbCancel Then
 				

@@ -24,7 +24,7 @@ Module modFillSubsList
             SubmissionString = Trim(Work.Title) & " to " & Trim(Market.Title) & " on " & cDateSubs.ShortFormatDate(Submission.DateSent)
 			' An unset Dateback converts to OA date 0, so only a real return date is shown;
 			' anything else reads as still out.
-			If CLng(Submission.Dateback.ToOADate) > 0 And CLng(Submission.Dateback.ToOADate) > 0 Then
+			If CLng(Submission.Dateback.ToOADate) > 0 Then
                 SubmissionString = SubmissionString & " (Returned " & cDateSubs.ShortFormatDate(Submission.Dateback)
 				If Submission.Sale Then
 					SubmissionString = SubmissionString & " - Sale)"
