@@ -27,7 +27,7 @@ Public Class frmWork
         Editing = False
         CurrentID = -1
         SetupForm()
-        ' Blocks until Exit hides the form.
+        ' Blocks until Exit closes the form.
         Me.ShowDialog()
         Exit Sub
 ErrorTrap:
